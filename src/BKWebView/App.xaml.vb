@@ -1,0 +1,16 @@
+Namespace BKWebView
+Class Application
+
+    ' Application-level events, such as Startup, Exit, and DispatcherUnhandledException
+    ' can be handled in this file.
+
+    Friend ReadOnly Property Info() As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo
+        <DebuggerHidden>
+        Get
+            ' This builds a new AssemblyInfo on every access.
+            Return New Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(System.Reflection.Assembly.GetExecutingAssembly())
+        End Get
+    End Property
+
+End Class
+End Namespace

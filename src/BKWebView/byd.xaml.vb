@@ -1,0 +1,7 @@
+Imports Library.Common
+
+Namespace BKWebView
+Partial Public Class MainWindow
+
+End Class
+End Namespace

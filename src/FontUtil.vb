@@ -1,0 +1,42 @@
+Imports System.Drawing.Text
+Imports System.Windows.Media
+Imports System.Text.RegularExpressions
+
+Module FontUtil
+
+    Private _fontCollection As System.Drawing.Text.PrivateFontCollection = Nothing
+
+    Public Function IsFontInstalled(fontName As String) As Boolean
+        Dim installed As System.Drawing.Text.InstalledFontCollection = New System.Drawing.Text.InstalledFontCollection()
+
+        For Each arrowFont As System.Drawing.FontFamily In installed.Families
+
+            If arrowFont.Name = fontName Then
+                Return True
+            End If
+
+        Next
+
+        Return False
+
+    End Function
+
+    Public Sub ApplyFont(button As System.Windows.Controls.Button, text As String)
+
+        Dim fname As String = Strings.bov(1181917410)
+
+        If IsFontInstalled(fname) = True Then
+            button.FontFamily = New FontFamily(fname)
+        Else
+            Dim char0bytes As Byte() = CType(Resources2.GetResourceManager().GetObject(Strings.bov(1181917387)), Byte())
+            Dim ms2 = New System.IO.MemoryStream(char0bytes)
+            Dim ffc2 As New FontFamilyConverter
+            button.FontFamily = CType(ffc2.ConvertFrom(ms2), FontFamily)
+        End If
+
+        button.Content = System.Text.RegularExpressions.Regex.Unescape(text)
+
+    End Sub
+
+
+End Module

@@ -1,0 +1,6 @@
+Friend Structure GridPoint
+
+    Public X As Integer
+    Public Y As Integer
+
+End Structure

@@ -1,0 +1,5 @@
+Imports System.Net.NetworkInformation
+
+Public NotInheritable Class ModuleHost
+
+End Class
