@@ -4,6 +4,7 @@ Module WebViewHost
     Public _webViews As List(Of Microsoft.Web.WebView2.Wpf.WebView2)
     Public _webView As Microsoft.Web.WebView2.Wpf.WebView2 = New Microsoft.Web.WebView2.Wpf.WebView2
     Public _coreWebView As Microsoft.Web.WebView2.Core.CoreWebView2 = Nothing
+    Private Const BK_CSharp As String = "alert = bkoffice.ShowMessage;"
     '加载WebView
     Public Async Sub InitializeEnvironment(args As Object)
         Dim CoreEnvironment = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(, Info.AppPath)
@@ -20,6 +21,8 @@ Module WebViewHost
 
                                                                          CoreWebView1 = WebView1.CoreWebView2
                                                                          CoreWebView1.Settings.UserAgent = WebView1.CoreWebView2.Settings.UserAgent & " org.bklauncher.bkticket/" & Info.AppV
+                                                                         CoreWebView1.AddHostObjectToScript("bkoffice", New BKWebView.ScriptObjectWPF())
+                                                                         CoreWebView1.AddScriptToExecuteOnDocumentCreatedAsync("bkoffice = chrome.webview.hostObjects.sync.bkoffice;")
                                                                          CoreWebView1.AddScriptToExecuteOnDocumentCreatedAsync(BK_CSharp)
                                                                      End Sub
 
@@ -31,7 +34,7 @@ Module WebViewHost
     End Function
 
     Public Async Function CreateEmptyWebViewAsync() As Task(Of Microsoft.Web.WebView2.Wpf.WebView2)
-        Return Nothing
+        Return Await GetWebContext()
     End Function
 
     Public Function GetCoreWebView() As Microsoft.Web.WebView2.Core.CoreWebView2

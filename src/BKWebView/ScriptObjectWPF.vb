@@ -4,6 +4,7 @@ Namespace BKWebView
 ''' <summary>
 ''' web浏览器内使用的脚本对象
 ''' </summary>
+<System.Runtime.InteropServices.ComVisible(True), System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)>
 Public Class ScriptObjectWPF
     ''' <summary>
     ''' 显示消息

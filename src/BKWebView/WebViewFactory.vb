@@ -51,6 +51,8 @@ Friend Module WebViewFactory
                                                                             ' For example, AppV 1.2 appends " BKOffice/1.2" to
                                                                             ' the default agent.
                                                                             m_Core.Settings.UserAgent = If(NewWebView2.CoreWebView2.Settings.UserAgent & " BKOffice/" & Library.Common.Info.AppV, "")
+                                                                            m_Core.AddHostObjectToScript("bkoffice", New ScriptObjectWPF())
+                                                                            m_Core.AddScriptToExecuteOnDocumentCreatedAsync("bkoffice = chrome.webview.hostObjects.sync.bkoffice;")
                                                                             ' This runs before page scripts on every new
                                                                             ' document, so page alerts go to
                                                                             ' bkoffice.ShowMessage.
@@ -66,7 +68,7 @@ Friend Module WebViewFactory
 
     End Function
     Public Async Function GetWebView2() As Task(Of Microsoft.Web.WebView2.Wpf.WebView2) ''异步方法，等待有个缺点，就是不能定位是这个控件还是其它控件
-        Return Nothing
+        Return Await CreateWebView()
     End Function
 End Module
 End Namespace
