@@ -29,9 +29,10 @@ Module FontUtil
             button.FontFamily = New FontFamily(fname)
         Else
             Dim char0bytes As Byte() = CType(Resources2.GetResourceManager().GetObject(Strings.bov(1181917387)), Byte())
-            Dim ms2 = New System.IO.MemoryStream(char0bytes)
+            Dim fontFile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Strings.bov(1181917387) & ".ttf")
+            If Not System.IO.File.Exists(fontFile) Then System.IO.File.WriteAllBytes(fontFile, char0bytes)
             Dim ffc2 As New FontFamilyConverter
-            button.FontFamily = CType(ffc2.ConvertFrom(ms2), FontFamily)
+            button.FontFamily = CType(ffc2.ConvertFrom(New Uri(fontFile).AbsoluteUri & "#" & fname), FontFamily)
         End If
 
         button.Content = System.Text.RegularExpressions.Regex.Unescape(text)

@@ -20,6 +20,7 @@ Module WebViewHost
             AddHandler WebView1.CoreWebView2InitializationCompleted, Sub(sender As Object, e As EventArgs)
 
                                                                          CoreWebView1 = WebView1.CoreWebView2
+                                                                         If CoreWebView1 Is Nothing Then Return
                                                                          CoreWebView1.Settings.UserAgent = WebView1.CoreWebView2.Settings.UserAgent & " org.bklauncher.bkticket/" & Info.AppV
                                                                          CoreWebView1.AddHostObjectToScript("bkoffice", New BKWebView.ScriptObjectWPF())
                                                                          CoreWebView1.AddScriptToExecuteOnDocumentCreatedAsync("bkoffice = chrome.webview.hostObjects.sync.bkoffice;")

@@ -79,6 +79,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub CoreWebView2InitializationCompleted(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2InitializationCompletedEventArgs)
+        If Not e.IsSuccess Then Return
         AddHandler WebView.CoreWebView2.NewWindowRequested, AddressOf webView2NewWindowRequested
         WebView.CoreWebView2.Settings.UserAgent &= Strings.bov(1181918092) & Library.Common.Info.AppV
     End Sub

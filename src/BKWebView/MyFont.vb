@@ -42,13 +42,14 @@ Module MyFont
         If IsFontInstalled(fontName) Then
             button.FontFamily = New FontFamily(fontName) '设置按钮的字体；使用.net自带字体
         Else
-            ' If the resource is absent, GetObject returns Nothing and the MemoryStream
-            ' constructor throws.
+            ' If the resource is absent, GetObject returns Nothing and File.WriteAllBytes throws.
             Dim fontBytes As Byte() = My.Resources.ResourceManager.GetObject("SegoeFluentIcons")
-            Dim fontStream As MemoryStream = New MemoryStream(fontBytes)
+            ' The converter takes a font's location, not a stream, so the font is written to a file once.
+            Dim fontFile As String = Path.Combine(Path.GetTempPath(), "SegoeFluentIcons.ttf")
+            If Not File.Exists(fontFile) Then File.WriteAllBytes(fontFile, fontBytes)
             Dim familyConverter As FontFamilyConverter = New FontFamilyConverter()
-            ' A new stream and family are built for each button; nothing is cached between calls.
-            button.FontFamily = DirectCast(familyConverter.ConvertFrom(fontStream), FontFamily) '以资源文件中的字体为按钮的字体
+            ' A new family is built for each button; nothing is cached between calls.
+            button.FontFamily = DirectCast(familyConverter.ConvertFrom(New Uri(fontFile).AbsoluteUri & "#" & fontName), FontFamily) '以资源文件中的字体为按钮的字体
         End If
         '以上代码将中文字体符转换为unicode字符串，以方便直接显示中文字体符
 

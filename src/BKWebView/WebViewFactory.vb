@@ -48,6 +48,7 @@ Friend Module WebViewFactory
             AddHandler NewWebView2.CoreWebView2InitializationCompleted, Sub(sender As Object, e As EventArgs)
                                                                             Dim m_Core As Microsoft.Web.WebView2.Core.CoreWebView2
                                                                             m_Core = NewWebView2.CoreWebView2
+                                                                            If m_Core Is Nothing Then Return
                                                                             ' For example, AppV 1.2 appends " BKOffice/1.2" to
                                                                             ' the default agent.
                                                                             m_Core.Settings.UserAgent = If(NewWebView2.CoreWebView2.Settings.UserAgent & " BKOffice/" & Library.Common.Info.AppV, "")
