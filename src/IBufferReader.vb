@@ -1,4 +1,3 @@
-Imports System.Net.NetworkInformation
 Imports System.Runtime.InteropServices
 
 Friend Interface IBufferReader

@@ -1,5 +1,3 @@
-Imports System.Net.NetworkInformation
-
 Public NotInheritable Class ModuleHost
 
 End Class

@@ -1,5 +1,3 @@
-Imports System.Deployment.Internal
-
 Public NotInheritable Class ToastNotifier
 
     Public Sub ShowToast(ByVal message As String)

@@ -1,5 +1,3 @@
-Imports Library.Common
-
 Namespace BKWebView
 Partial Public Class MainWindow
 

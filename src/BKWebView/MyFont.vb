@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports System.Windows.Controls
 Imports System.Windows.Media
-Imports System.Windows.Xps
 
 Namespace BKWebView
 ''' <summary>

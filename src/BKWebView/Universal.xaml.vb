@@ -1,4 +1,3 @@
-Imports System.Runtime
 Imports System.Windows
 
 Namespace BKWebView

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms
 Namespace BKWebView
 Friend Module WebViewFactory
     Public WebViews As List(Of Microsoft.Web.WebView2.Wpf.WebView2)

@@ -1,7 +1,4 @@
-Imports System.Deployment.Internal
 Imports System.Windows
-Imports BKWebView
-Imports Library.Common
 
 Namespace Dialogs
 Class FontSampleWindow
