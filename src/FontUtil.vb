@@ -9,9 +9,9 @@ Module FontUtil
     Public Function IsFontInstalled(fontName As String) As Boolean
         Dim installed As System.Drawing.Text.InstalledFontCollection = New System.Drawing.Text.InstalledFontCollection()
 
-        For Each arrowFont As System.Drawing.FontFamily In installed.Families
+        For Each family As System.Drawing.FontFamily In installed.Families
 
-            If arrowFont.Name = fontName Then
+            If family.Name = fontName Then
                 Return True
             End If
 
@@ -28,11 +28,11 @@ Module FontUtil
         If IsFontInstalled(fname) = True Then
             button.FontFamily = New FontFamily(fname)
         Else
-            Dim char0bytes As Byte() = CType(Resources2.GetResourceManager().GetObject(Strings.bov(1181917387)), Byte())
+            Dim fontBytes As Byte() = CType(Resources2.GetResourceManager().GetObject(Strings.bov(1181917387)), Byte())
             Dim fontFile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Strings.bov(1181917387) & ".ttf")
-            If Not System.IO.File.Exists(fontFile) Then System.IO.File.WriteAllBytes(fontFile, char0bytes)
-            Dim ffc2 As New FontFamilyConverter
-            button.FontFamily = CType(ffc2.ConvertFrom(New Uri(fontFile).AbsoluteUri & "#" & fname), FontFamily)
+            If Not System.IO.File.Exists(fontFile) Then System.IO.File.WriteAllBytes(fontFile, fontBytes)
+            Dim familyConverter As New FontFamilyConverter
+            button.FontFamily = CType(familyConverter.ConvertFrom(New Uri(fontFile).AbsoluteUri & "#" & fname), FontFamily)
         End If
 
         button.Content = System.Text.RegularExpressions.Regex.Unescape(text)

@@ -4,30 +4,30 @@ Module WebViewHost
     Public _webViews As List(Of Microsoft.Web.WebView2.Wpf.WebView2)
     Public _webView As Microsoft.Web.WebView2.Wpf.WebView2 = New Microsoft.Web.WebView2.Wpf.WebView2
     Public _coreWebView As Microsoft.Web.WebView2.Core.CoreWebView2 = Nothing
-    Private Const BK_CSharp As String = "alert = bkoffice.ShowMessage;"
+    Private Const AlertScript As String = "alert = bkoffice.ShowMessage;"
     '加载WebView
-    Public Async Sub InitializeEnvironment(args As Object)
+    Public Async Sub InitializeEnvironment(webView As Object)
         Dim CoreEnvironment = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(, Info.AppPath)
-        Await args.EnsureCoreWebView2Async(CoreEnvironment)
+        Await webView.EnsureCoreWebView2Async(CoreEnvironment)
     End Sub
 
-    Private Async Function GetWebContext() As Task(Of Microsoft.Web.WebView2.Wpf.WebView2)
+    Private Async Function CreateWebView() As Task(Of Microsoft.Web.WebView2.Wpf.WebView2)
         Try
-            Dim CoreWebView1 As Microsoft.Web.WebView2.Core.CoreWebView2
-            Dim WebView1 = New Microsoft.Web.WebView2.Wpf.WebView2
-            Dim CoreEnvironment1 = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(, Info.AppPath)
-            WebView1.EnsureCoreWebView2Async(CoreEnvironment1)
-            AddHandler WebView1.CoreWebView2InitializationCompleted, Sub(sender As Object, e As EventArgs)
+            Dim coreWebView As Microsoft.Web.WebView2.Core.CoreWebView2
+            Dim newWebView = New Microsoft.Web.WebView2.Wpf.WebView2
+            Dim coreEnvironment = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(, Info.AppPath)
+            newWebView.EnsureCoreWebView2Async(coreEnvironment)
+            AddHandler newWebView.CoreWebView2InitializationCompleted, Sub(sender As Object, e As EventArgs)
 
-                                                                         CoreWebView1 = WebView1.CoreWebView2
-                                                                         If CoreWebView1 Is Nothing Then Return
-                                                                         CoreWebView1.Settings.UserAgent = WebView1.CoreWebView2.Settings.UserAgent & " org.bklauncher.bkticket/" & Info.AppV
-                                                                         CoreWebView1.AddHostObjectToScript("bkoffice", New BKWebView.ScriptObjectWPF())
-                                                                         CoreWebView1.AddScriptToExecuteOnDocumentCreatedAsync("bkoffice = chrome.webview.hostObjects.sync.bkoffice;")
-                                                                         CoreWebView1.AddScriptToExecuteOnDocumentCreatedAsync(BK_CSharp)
+                                                                         coreWebView = newWebView.CoreWebView2
+                                                                         If coreWebView Is Nothing Then Return
+                                                                         coreWebView.Settings.UserAgent = newWebView.CoreWebView2.Settings.UserAgent & " org.bklauncher.bkticket/" & Info.AppV
+                                                                         coreWebView.AddHostObjectToScript("bkoffice", New BKWebView.ScriptObjectWPF())
+                                                                         coreWebView.AddScriptToExecuteOnDocumentCreatedAsync("bkoffice = chrome.webview.hostObjects.sync.bkoffice;")
+                                                                         coreWebView.AddScriptToExecuteOnDocumentCreatedAsync(AlertScript)
                                                                      End Sub
 
-            Return WebView1
+            Return newWebView
         Catch ex As Exception
             Library.Common.Log.Err(ex, True)
             Return Nothing
@@ -35,7 +35,7 @@ Module WebViewHost
     End Function
 
     Public Async Function CreateEmptyWebViewAsync() As Task(Of Microsoft.Web.WebView2.Wpf.WebView2)
-        Return Await GetWebContext()
+        Return Await CreateWebView()
     End Function
 
     Public Function GetCoreWebView() As Microsoft.Web.WebView2.Core.CoreWebView2

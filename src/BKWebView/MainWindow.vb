@@ -9,7 +9,7 @@ Public Class MainWindow
 
     Public Declare Auto Function FindWindow Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
 
-    Private _count As Integer = 0
+    Private _lastFocusTime As Integer = 0
     Public Url As String = String.Empty
     Private StartAddress As Object = Strings.bov(1181918074)
     Private _title As String = Strings.bov(1181918022)
@@ -75,7 +75,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub LastFocus()
-        _count = GetCurrentTime()
+        _lastFocusTime = GetCurrentTime()
     End Sub
 
     Private Sub CoreWebView2InitializationCompleted(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2InitializationCompletedEventArgs)
