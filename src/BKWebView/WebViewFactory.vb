@@ -33,9 +33,9 @@ Friend Module WebViewFactory
             Return (True)
         End If
     End Function
-    Public Async Sub Init(foo)
+    Public Async Sub Init(webView)
         Dim Core As Microsoft.Web.WebView2.Core.CoreWebView2Environment = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(Nothing, Library.Common.Info.AppPath)
-        Await foo.EnsureCoreWebView2Async(Core) ''组件下载到程序目录
+        Await webView.EnsureCoreWebView2Async(Core) ''组件下载到程序目录
     End Sub
     Private Async Function CreateWebView() As Task(Of Microsoft.Web.WebView2.Wpf.WebView2) ''每个控件带一个核心，非单例
         Try
@@ -50,7 +50,7 @@ Friend Module WebViewFactory
                                                                             If m_Core Is Nothing Then Return
                                                                             ' For example, AppV 1.2 appends " BKOffice/1.2" to
                                                                             ' the default agent.
-                                                                            m_Core.Settings.UserAgent = If(NewWebView2.CoreWebView2.Settings.UserAgent & " BKOffice/" & Library.Common.Info.AppV, "")
+                                                                            m_Core.Settings.UserAgent = NewWebView2.CoreWebView2.Settings.UserAgent & " BKOffice/" & Library.Common.Info.AppV
                                                                             m_Core.AddHostObjectToScript("bkoffice", New ScriptObjectWPF())
                                                                             m_Core.AddScriptToExecuteOnDocumentCreatedAsync("bkoffice = chrome.webview.hostObjects.sync.bkoffice;")
                                                                             ' This runs before page scripts on every new
